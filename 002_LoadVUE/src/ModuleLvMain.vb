@@ -1,0 +1,54 @@
+Option Compare Text
+
+Imports System.Management
+Imports Microsoft.Win32
+
+Module ModuleLvMain
+
+    Public gLsDevices_ As clsLsDevices
+
+    'Application main entry point
+    Public Sub Main()
+        Application.EnableVisualStyles()
+
+        frmSplash.ShowDialog()
+        ' frmSplash sets gLsDevices_ during its scan; with zero devices Main returns and the
+        ' application exits without the main form.
+        If gLsDevices_.Count = 0 Then
+            ' No devices found. Application aborting...
+            Return
+        Else
+            Application.Run(New frmCalibrateSensor)
+        End If
+    End Sub 'Main
+
+    Public Function GetInterfaceType() As String
+        Dim pIniFile As New LvIniFile
+        Dim strInterfaceType As String
+
+        pIniFile.Section = "Interface"
+        ' Returns an empty string when no Type entry exists under Interface.
+        strInterfaceType = pIniFile.GetString("Type", "")
+        pIniFile = Nothing
+
+        Return strInterfaceType
+    End Function
+
+    Sub SetInterfaceType(ByVal interfaceType As String)
+        Dim pIniFile As New LvIniFile
+
+        pIniFile.Section = "Interface"
+        pIniFile.WriteString("Type", interfaceType)
+        pIniFile = Nothing
+    End Sub
+
+    Sub ClearInterfaceType()
+        Dim pIniFile As New LvIniFile
+
+        pIniFile.Section = "Interface"
+        ' Same "None" value frmSelectInterface saves when closed without a choice.
+        pIniFile.WriteString("Type", "None")
+        pIniFile = Nothing
+    End Sub
+
+End Module
