@@ -1,6 +1,6 @@
 Option Compare Text
 
-Module Hourglass
+Public Module Hourglass
 
     ''' <summary>
     ''' Nesting count: the default cursor returns only once every ShowHourglass call is released, or
