@@ -315,7 +315,7 @@ Public Class clsLsDevices
 
     End Sub
 
-    Public Function Contains(ByVal item As clsLsDevice) As Boolean Implements System.Collections.Generic.ICollection(Of clsLsDevice).Contains
+    Public Overloads Function Contains(ByVal item As clsLsDevice) As Boolean Implements System.Collections.Generic.ICollection(Of clsLsDevice).Contains
         Contains = lsDevices_.Contains(item)
     End Function
 

@@ -6,6 +6,7 @@ Imports Microsoft.Win32
 Module ModuleLvMain
 
     Public gLsDevices_ As clsLsDevices
+    Public _gUseHighSpeed As Boolean
 
     'Application main entry point
     Public Sub Main()

@@ -595,9 +595,9 @@ Public Class clsCalDataSet
                     Return _cFit2Way.y(cc, IIf(loadDir = "Up", 1, 2))
                 End If
                 Return 0
-            Case LvCurveFit.Enum_FIT_TYPE.Pwl1way
+            Case LvCurveFit.Enum_FIT_TYPE.Pwl
                 Return _pwlFitUpOnly.y(cc)
-            Case LvCurveFit.Enum_FIT_TYPE.Pwl1wayOffset
+            Case LvCurveFit.Enum_FIT_TYPE.PwlOffset
                 ' When there is no down-only offset fit, the up-only one is used for both
                 ' directions.
                 If loadDir = "Up" Then
@@ -615,9 +615,9 @@ Public Class clsCalDataSet
                 If _pwl2Way IsNot Nothing Then
                     Return _pwl2Way.y(cc, IIf(loadDir = "Up", 1, 2))
                 End If
-            Case LvCurveFit.Enum_FIT_TYPE.Spline1Way
+            Case LvCurveFit.Enum_FIT_TYPE.CubicSpline1Way
                 Return _spline1Way.y(cc)
-            Case LvCurveFit.Enum_FIT_TYPE.Spline2Way
+            Case LvCurveFit.Enum_FIT_TYPE.CubicSpline2Way
                 Return _spline2Way.y(cc, IIf(loadDir = "Up", 1, 2))
             Case Else
                 Throw New ArgumentException("Invalid curve fit type")

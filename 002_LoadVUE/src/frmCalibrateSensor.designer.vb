@@ -537,7 +537,7 @@ Partial Class frmCalibrateSensor
         Me.CalibrateUserControl1.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
                     Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
         Me.CalibrateUserControl1.Location = New System.Drawing.Point(0, 0)
-        Me.CalibrateUserControl1.mode = LvMfgUserControls.calibrateUserControl.Enum_MODE.normal
+        Me.CalibrateUserControl1.mode = LvMfgUserControls.calibrateUserControl.Enum_MODE.calibrateDigital
         Me.CalibrateUserControl1.Name = "CalibrateUserControl1"
         Me.CalibrateUserControl1.Size = New System.Drawing.Size(444, 551)
         Me.CalibrateUserControl1.TabIndex = 82

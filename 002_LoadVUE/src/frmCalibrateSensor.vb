@@ -533,7 +533,7 @@ Public Class frmCalibrateSensor
             maxCalibrationPoints_ = Math.Min(100, .GetInteger("MaxCalibrationPoints", 9))
 
             CalibrateUserControl1.MaxCalibrationPoints = maxCalibrationPoints_
-            CalibrateUserControl1.mode = LvMfgUserControls.calibrateUserControl.Enum_MODE.normal
+            CalibrateUserControl1.mode = LvMfgUserControls.calibrateUserControl.Enum_MODE.calibrateDigital
 
         End With
 

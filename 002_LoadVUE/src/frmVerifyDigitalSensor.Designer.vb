@@ -336,7 +336,7 @@ Partial Class frmVerifyDigitalSensor
         Me.VerifyUserControl1.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
                     Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
         Me.VerifyUserControl1.Location = New System.Drawing.Point(0, 0)
-        Me.VerifyUserControl1.mode = LvMfgUserControls.calibrateUserControl.Enum_MODE.verifyUsb
+        Me.VerifyUserControl1.mode = LvMfgUserControls.calibrateUserControl.Enum_MODE.verifyDigital
         Me.VerifyUserControl1.Name = "VerifyUserControl1"
         Me.VerifyUserControl1.Size = New System.Drawing.Size(720, 504)
         Me.VerifyUserControl1.TabIndex = 79
@@ -653,7 +653,7 @@ Partial Class frmVerifyDigitalSensor
         Me.CalibrateUserControl1.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
                     Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
         Me.CalibrateUserControl1.Location = New System.Drawing.Point(0, 0)
-        Me.CalibrateUserControl1.mode = LvMfgUserControls.calibrateUserControl.Enum_MODE.calibrateUsb
+        Me.CalibrateUserControl1.mode = LvMfgUserControls.calibrateUserControl.Enum_MODE.calibrateDigital
         Me.CalibrateUserControl1.Name = "CalibrateUserControl1"
         Me.CalibrateUserControl1.Size = New System.Drawing.Size(385, 595)
         Me.CalibrateUserControl1.TabIndex = 75

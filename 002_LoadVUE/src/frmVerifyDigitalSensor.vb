@@ -44,7 +44,7 @@ Public Class frmVerifyDigitalSensor
     Private _dbCalSets As New List(Of clsCalDataSet)
     Private _localCalSets As New List(Of clsCalDataSet)
 
-    Private _currentCurveFitMethod As Enum_FIT_TYPE = Enum_FIT_TYPE.cubicFit
+    Private _currentCurveFitMethod As Enum_FIT_TYPE = Enum_FIT_TYPE.Cubic
 
     Private _runType As clsGlobals.Enum_RUN_TYPE = clsGlobals.Enum_RUN_TYPE.Verification
 
@@ -103,13 +103,13 @@ Public Class frmVerifyDigitalSensor
             ' cubicFit + 2.
             .RowCount = 10
             Dim i As Short = 0
-            While i <= Enum_FIT_TYPE.cubicFit
+            While i <= Enum_FIT_TYPE.Cubic
                 .Rows(i).Cells(0).Value = "k" & i.ToString
                 i += 1
             End While
 
-            .Rows(Enum_FIT_TYPE.cubicFit + 1).Cells(0).Value = "r^2"
-            .Rows(Enum_FIT_TYPE.cubicFit + 2).Cells(0).Value = "Error(%)"
+            .Rows(Enum_FIT_TYPE.Cubic + 1).Cells(0).Value = "r^2"
+            .Rows(Enum_FIT_TYPE.Cubic + 2).Cells(0).Value = "Error(%)"
             .Rows(6).Selected = True
         End With
     End Sub
@@ -154,15 +154,15 @@ Public Class frmVerifyDigitalSensor
         cmbVerifyLoadType.SelectedIndex = 0
 
         With cmbCurveFitMethod
-            .Items.Add(New ValueDescriptionPair(Enum_FIT_TYPE.linearFit, "Linear Fit"))
-            .Items.Add(New ValueDescriptionPair(Enum_FIT_TYPE.quadraticFit, "Quadratic Fit"))
-            .Items.Add(New ValueDescriptionPair(Enum_FIT_TYPE.cubicFit, "Cubic Fit"))
-            .Items.Add(New ValueDescriptionPair(Enum_FIT_TYPE.cubicFitDualSided, "Cubic Fit(2Way)"))
-            .Items.Add(New ValueDescriptionPair(Enum_FIT_TYPE.pwlFit, "PWL 1Way"))
-            .Items.Add(New ValueDescriptionPair(Enum_FIT_TYPE.splineFit, "Spline 1Way"))
-            .Items.Add(New ValueDescriptionPair(Enum_FIT_TYPE.pwlOffsetFit, "PWL 1Way With Offset(Delta)"))
-            .Items.Add(New ValueDescriptionPair(Enum_FIT_TYPE.pwlDualSidedFit, "PWL 2Way"))
-            .Items.Add(New ValueDescriptionPair(Enum_FIT_TYPE.splineDualSidedFit, "Spline 2Way"))
+            .Items.Add(New ValueDescriptionPair(Enum_FIT_TYPE.Linear, "Linear Fit"))
+            .Items.Add(New ValueDescriptionPair(Enum_FIT_TYPE.Quadratic, "Quadratic Fit"))
+            .Items.Add(New ValueDescriptionPair(Enum_FIT_TYPE.Cubic, "Cubic Fit"))
+            .Items.Add(New ValueDescriptionPair(Enum_FIT_TYPE.Cubic2Way, "Cubic Fit(2Way)"))
+            .Items.Add(New ValueDescriptionPair(Enum_FIT_TYPE.Pwl, "PWL 1Way"))
+            .Items.Add(New ValueDescriptionPair(Enum_FIT_TYPE.CubicSpline1Way, "Spline 1Way"))
+            .Items.Add(New ValueDescriptionPair(Enum_FIT_TYPE.PwlOffset, "PWL 1Way With Offset(Delta)"))
+            .Items.Add(New ValueDescriptionPair(Enum_FIT_TYPE.Pwl2Way, "PWL 2Way"))
+            .Items.Add(New ValueDescriptionPair(Enum_FIT_TYPE.CubicSpline2Way, "Spline 2Way"))
             .SelectedIndex = 2
         End With
         pnlSDI.Dock = DockStyle.Fill
@@ -371,10 +371,10 @@ Public Class frmVerifyDigitalSensor
         End With
 
         CalibrateUserControl1.MaxCalibrationPoints = 100
-        CalibrateUserControl1.mode = LvMfgUserControls.calibrateUserControl.Enum_MODE.calibrateUsb
+        CalibrateUserControl1.mode = LvMfgUserControls.calibrateUserControl.Enum_MODE.calibrateDigital
 
         Me.VerifyUserControl1.MaxCalibrationPoints = maxCalibrationPoints_
-        VerifyUserControl1.mode = LvMfgUserControls.calibrateUserControl.Enum_MODE.verify
+        VerifyUserControl1.mode = LvMfgUserControls.calibrateUserControl.Enum_MODE.verifyDigital
 
 
         ' One tooltip slot per verify point.
@@ -595,23 +595,23 @@ Public Class frmVerifyDigitalSensor
                 If _currentCalSet.PointCount >= 2 Then
                     .Rows(0).Cells(2).Value = Format(_currentCalSet.LinearFit.Coeff(0), _coeffDispFormat)   'Set k0 to the linear fit intercept.
                     .Rows(1).Cells(2).Value = Format(_currentCalSet.LinearFit.Coeff(1), _coeffDispFormat)
-                    .Rows(Enum_FIT_TYPE.cubicFit + 1).Cells(2).Value = Format(_currentCalSet.LinearFit.RSquared, _coeffDispFormat)
-                    .Rows(Enum_FIT_TYPE.cubicFit + 2).Cells(2).Value = String.Concat(_currentCalSet.LinearFit.FullScaleErrorPercent.ToString("0.000"), "%")
+                    .Rows(Enum_FIT_TYPE.Cubic + 1).Cells(2).Value = Format(_currentCalSet.LinearFit.RSquared, _coeffDispFormat)
+                    .Rows(Enum_FIT_TYPE.Cubic + 2).Cells(2).Value = String.Concat(_currentCalSet.LinearFit.FullScaleErrorPercent.ToString("0.000"), "%")
                 End If
                 If _currentCalSet.PointCount >= 3 Then
                     .Rows(0).Cells(3).Value = Format(_currentCalSet.QuadraticFit.Coeff(0), _coeffDispFormat)
                     .Rows(1).Cells(3).Value = Format(_currentCalSet.QuadraticFit.Coeff(1), _coeffDispFormat)
                     .Rows(2).Cells(3).Value = Format(_currentCalSet.QuadraticFit.Coeff(2), _coeffDispFormat)
-                    .Rows(Enum_FIT_TYPE.cubicFit + 1).Cells(3).Value = Format(_currentCalSet.QuadraticFit.RSquared, _coeffDispFormat)
-                    .Rows(Enum_FIT_TYPE.cubicFit + 2).Cells(3).Value = String.Concat(_currentCalSet.QuadraticFit.FullScaleErrorPercent.ToString("0.000"), "%")
+                    .Rows(Enum_FIT_TYPE.Cubic + 1).Cells(3).Value = Format(_currentCalSet.QuadraticFit.RSquared, _coeffDispFormat)
+                    .Rows(Enum_FIT_TYPE.Cubic + 2).Cells(3).Value = String.Concat(_currentCalSet.QuadraticFit.FullScaleErrorPercent.ToString("0.000"), "%")
                 End If
                 If _currentCalSet.PointCount >= 4 Then
                     .Rows(0).Cells(4).Value = Format(_currentCalSet.CubicFit.Coeff(0), _coeffDispFormat)
                     .Rows(1).Cells(4).Value = Format(_currentCalSet.CubicFit.Coeff(1), _coeffDispFormat)
                     .Rows(2).Cells(4).Value = Format(_currentCalSet.CubicFit.Coeff(2), _coeffDispFormat)
                     .Rows(3).Cells(4).Value = Format(_currentCalSet.CubicFit.Coeff(3), _coeffDispFormat)
-                    .Rows(Enum_FIT_TYPE.cubicFit + 1).Cells(4).Value = Format(_currentCalSet.CubicFit.RSquared, _coeffDispFormat)
-                    .Rows(Enum_FIT_TYPE.cubicFit + 2).Cells(4).Value = String.Concat(_currentCalSet.CubicFit.FullScaleErrorPercent.ToString("0.000"), "%")
+                    .Rows(Enum_FIT_TYPE.Cubic + 1).Cells(4).Value = Format(_currentCalSet.CubicFit.RSquared, _coeffDispFormat)
+                    .Rows(Enum_FIT_TYPE.Cubic + 2).Cells(4).Value = String.Concat(_currentCalSet.CubicFit.FullScaleErrorPercent.ToString("0.000"), "%")
                 End If
 
                 ' The warning is hidden, and the method list shown, only when statistics were
@@ -638,7 +638,7 @@ Public Class frmVerifyDigitalSensor
         _currentCurveFitMethod = CType(value.Value, Enum_FIT_TYPE)
 
         ' A two-way cubic needs at least 4 points in each direction.
-        If _currentCurveFitMethod = Enum_FIT_TYPE.cubicFitDualSided Then MsgBox("Make sure there are at least 4 points in each direction.")
+        If _currentCurveFitMethod = Enum_FIT_TYPE.Cubic2Way Then MsgBox("Make sure there are at least 4 points in each direction.")
     End Sub
 
     Private Sub cmdViewCalibration_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdViewCalibration.Click
