@@ -129,7 +129,7 @@ Public Class clsLsDevices
                         DetectFtdiWidgetType(comPort, ftdiBaud, lsDevType)
 
                         Select Case lsDevType
-                            Case clsLsDevice.Enum_LsDevice.FCM
+                            Case clsLsDevice.Enum_LsDevice.FCM, clsLsDevice.Enum_LsDevice.iLoad
                                 ' This path stores the full PnP device id. The registry and
                                 ' enumeration paths store the configured vid/pid instead.
                                 lsDevices_.Add(New clsLsFcmCalibrate(comPort, ftdiBaud, lsDevType, pnpDeviceId))
@@ -169,7 +169,7 @@ Public Class clsLsDevices
                             If CType(val, String) = comPort Then
                                 DetectFtdiWidgetType(comPort, ftdiBaud, lsDevType)
                                 Select Case lsDevType
-                                    Case clsLsDevice.Enum_LsDevice.FCM
+                                    Case clsLsDevice.Enum_LsDevice.FCM, clsLsDevice.Enum_LsDevice.iLoad
                                         lsDevices_.Add(New clsLsFcmCalibrate(comPort, ftdiBaud, lsDevType, ftdiVidPid_))
                                 End Select
                             End If
@@ -194,7 +194,7 @@ Public Class clsLsDevices
             Try
                 DetectFtdiWidgetType(comPort, ftdiBaud, lsDevType)
                 Select Case lsDevType
-                    Case clsLsDevice.Enum_LsDevice.FCM
+                    Case clsLsDevice.Enum_LsDevice.FCM, clsLsDevice.Enum_LsDevice.iLoad
                         lsDevices_.Add(New clsLsFcmCalibrate(comPort, ftdiBaud, lsDevType, ftdiVidPid_))
                 End Select
             Catch ex As Exception
@@ -279,8 +279,8 @@ Public Class clsLsDevices
                     End If
                 End Try
             End With
-            ' Like with Option Compare Text also accepts lower-case "fcm" prefixes. DS3000, DQ4000
-            ' and iLoad are recognized here, but the shown callers add only FCM units to the list.
+            ' Like with Option Compare Text also accepts lower-case "fcm" prefixes. DS3000 and DQ4000
+            ' are recognized here, but the callers add only FCM and iLoad units to the list.
             If testPortType Like "FCM*" Then
                 comPortType = clsLsDevice.Enum_LsDevice.FCM
                 Exit For
@@ -455,7 +455,7 @@ Public Class clsLsDevices
             Try
                 DetectFtdiWidgetType(comPort, ftdiBaud, lsDevType, True)
                 Select Case lsDevType
-                    Case clsLsDevice.Enum_LsDevice.FCM
+                    Case clsLsDevice.Enum_LsDevice.FCM, clsLsDevice.Enum_LsDevice.iLoad
                         lsDevices_.Add(New clsLsFcmCalibrate(comPort, ftdiBaud, lsDevType, "0"))
                 End Select
             Catch ex As Exception

@@ -19,7 +19,21 @@ Module ModuleLvMain
             ' No devices found. Application aborting...
             Return
         Else
-            Application.Run(New frmCalibrateSensor)
+            ' The choice is saved as [Interface] Type. It is cleared before each window runs, so
+            ' only the Verify and Run Cal buttons, which save the other window's type, open another.
+            frmSelectInterface.ShowDialog()
+            Do
+                Select Case GetInterfaceType()
+                    Case "USB Sensor-Cal"
+                        ClearInterfaceType()
+                        Application.Run(New frmCalibrateSensor)
+                    Case "USB Sensor-Verify"
+                        ClearInterfaceType()
+                        Application.Run(New frmVerifyDigitalSensor)
+                    Case Else
+                        Exit Do
+                End Select
+            Loop
         End If
     End Sub 'Main
 

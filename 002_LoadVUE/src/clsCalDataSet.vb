@@ -489,6 +489,7 @@ Public Class clsCalDataSet
         Dim count As UInt16
         Dim nPoint As UInt16
         sectionName = String.Format("{0}__{1}__Calibration", _sensorName, _outputType.ToString)
+        loadIni.Section = sectionName
         If loadIni.SectionExists() Then
             'The section already exists
             If MsgBox(My.Resources.existsLocally.Replace("%s", _sensorName), _
@@ -497,7 +498,6 @@ Public Class clsCalDataSet
             End If
         End If
 
-        loadIni.Section = sectionName
         nPoint = PointCount
         ' The current time is written, not CalDate.
         loadIni.WriteString("DateTime", Now.ToString)
