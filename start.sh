@@ -3,7 +3,8 @@
 #   ./start.sh [--firmware v9E] [--load FILE] [--port /dev/ttyUSB0] [--comm FCM] [program switches...]
 # --firmware names one of LoadVUE's firmware settings (v7H v9APWL v8D v9C v9E vCSD1 vProdU),
 # DQ4000, or production (a firmware line with no known id). The load on the sensor, in lb, is the
-# number in the load file. Under xvfb-run it runs the same: xvfb-run -a ./start.sh
+# number in the load file. Under xvfb-run it runs the same: xvfb-run -a ./start.sh (on a bare X
+# server with no window manager, which Mono's forms need to be activated, it starts openbox).
 set -euo pipefail
 cd "$(dirname "$0")"
 firmware=v9E; load="${TMPDIR:-/tmp}/loadvue-applied-load.txt"; port=/dev/ttyUSB0; comm=()
@@ -32,5 +33,10 @@ mono stubs/SensorStandIn/bin/Debug/net48/SensorStandIn.exe --port "$port" --firm
 sensor=$!
 trap 'kill $sensor 2>/dev/null; rm -f "$port"' EXIT
 for _ in $(seq 50); do [ -e "$port" ] && break; sleep 0.2; done
+if ! xprop -root _NET_SUPPORTING_WM_CHECK 2>/dev/null | grep -q "window id"; then
+  openbox >/dev/null 2>&1 &
+  wm=$!
+  trap 'kill $sensor $wm 2>/dev/null; rm -f "$port"' EXIT
+fi
 echo "Sensor stand-in on $port, firmware line \"$line\"; applied load: $load"
-LD_PRELOAD="$PWD/$out/libptyioctl.so" MONO_IOMAP=all mono "$out/LoadVUE.exe" /UseEnum "$@"
+FONTCONFIG_FILE="$PWD/stubs/fonts/fonts.conf" LD_PRELOAD="$PWD/$out/libptyioctl.so" MONO_IOMAP=all mono "$out/LoadVUE.exe" /UseEnum "$@"

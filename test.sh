@@ -1,8 +1,15 @@
 #!/usr/bin/env bash
-# Builds every part and runs the tests under Mono with xunit's console runner.
+# Builds every part and runs the tests under Mono with xunit's console runner, on a virtual X
+# display (xvfb-run), with the stand-ins of stubs/ in place.
 set -euo pipefail
 cd "$(dirname "$0")"
-dotnet build LoadVUE-MFG.sln -nologo -v q -clp:ErrorsOnly
+if [ "${1:-}" != "--run" ]; then
+  dotnet build LoadVUE-MFG.sln -nologo -v q -clp:ErrorsOnly
+  stubs/native/build.sh 002_LoadVUE/src/bin/Debug/net48 tests/LoadVUE.Tests/bin/Debug/net48
+  exec xvfb-run -a -s "-screen 0 1400x900x24" "$0" --run
+fi
+export LD_PRELOAD="$PWD/tests/LoadVUE.Tests/bin/Debug/net48/libptyioctl.so" MONO_IOMAP=all
+export FONTCONFIG_FILE="$PWD/stubs/fonts/fonts.conf"
 packages=$(dotnet nuget locals global-packages -l | sed 's/^global-packages: //')
 runner="$packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
 status=0; total=0; failed=0; skipped=0

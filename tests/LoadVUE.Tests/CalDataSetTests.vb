@@ -7,7 +7,7 @@ Imports LoadVUE.clsGlobals
 Public Class CalDataSetTests
 
     ' Up: load = 0.1 cc - 100; down: load = 0.09 cc - 50; both meet at the top point cc 5000.
-    Private Shared Function TwoWayRun(ByVal name As String) As clsCalDataSet
+    Friend Shared Function TwoWayRun(ByVal name As String) As clsCalDataSet
         Dim cal As New clsCalDataSet(name, Enum_SENSOR_OUTPUT.Digital)
         For Each cc As Double In {1000.0, 2000, 3000, 4000, 5000}
             cal.AddPoint(0.1 * cc - 100, cc, cc + 1, cc + 2, 21.5)
@@ -42,6 +42,30 @@ Public Class CalDataSetTests
         Assert.Equal("Tension", back.LoadDirection)
         Assert.InRange((Now - back.CalDate).TotalSeconds, 0, 60)
         Assert.Null(clsCalDataSet.ReadCalDataSetFromIniFile("RT-2", Enum_SENSOR_OUTPUT.Digital))
+    End Sub
+
+    <Fact>
+    Public Sub SavingOverASensorsOwnSectionAsksFirst()
+        DeleteIniFile()
+        Dim questions As New List(Of String)
+        ' Closes each message box as it opens (Cancel), noting what it asked.
+        Using closer As New Windows.Forms.Timer With {.Interval = 300}
+            AddHandler closer.Tick,
+                Sub()
+                    For Each f As Windows.Forms.Form In New List(Of Windows.Forms.Form)(Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form)())
+                        questions.Add(f.GetType().Name)
+                        f.Close()
+                    Next
+                End Sub
+            closer.Start()
+            Assert.True(TwoWayRun("OW-1").WriteCalDataSetToIniFile())
+            Assert.Empty(questions)
+            Dim second As clsCalDataSet = TwoWayRun("OW-1")
+            second.LoadDirection = "Tension"
+            Assert.False(second.WriteCalDataSetToIniFile())
+            Assert.Single(questions)
+        End Using
+        Assert.Equal("Compression", clsCalDataSet.ReadCalDataSetFromIniFile("OW-1", Enum_SENSOR_OUTPUT.Digital).LoadDirection)
     End Sub
 
     <Fact>
