@@ -283,7 +283,6 @@ Partial Class frmCalibrateSensor
         Me.cmdVerify.Text = "Verify"
         Me.cmdVerify.TextAlign = System.Drawing.ContentAlignment.BottomCenter
         Me.cmdVerify.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
-        Me.cmdVerify.Visible = False
         '
         'ToolStripSeparator2
         '
