@@ -8,6 +8,10 @@ if [ "${1:-}" != "--run" ]; then
   stubs/native/build.sh 002_LoadVUE/src/bin/Debug/net48 tests/LoadVUE.Tests/bin/Debug/net48
   exec xvfb-run -a -s "-screen 0 1400x900x24" "$0" --run
 fi
+# Mono's forms are activated only by a window manager.
+openbox >/dev/null 2>&1 &
+wm=$!
+trap 'kill $wm 2>/dev/null' EXIT
 export LD_PRELOAD="$PWD/tests/LoadVUE.Tests/bin/Debug/net48/libptyioctl.so" MONO_IOMAP=all
 export FONTCONFIG_FILE="$PWD/stubs/fonts/fonts.conf"
 packages=$(dotnet nuget locals global-packages -l | sed 's/^global-packages: //')

@@ -1,20 +1,8 @@
-Imports System.Collections.ObjectModel
-Imports System.Reflection
-Imports Microsoft.VisualBasic.ApplicationServices
-
 Public Class ScanTests
-    ''' <summary>
-    ''' The program's own /UseEnum switch, as the README's start command passes it.
-    ''' </summary>
-    Private Shared Sub UseEnumSwitch()
-        GetType(ConsoleApplicationBase).GetProperty("InternalCommandLine", BindingFlags.Instance Or BindingFlags.NonPublic) _
-            .SetValue(LoadVUE.My.MyProject.Application, New ReadOnlyCollection(Of String)({"/UseEnum"}), Nothing)
-    End Sub
-
     <Fact>
     Public Sub ScanListsAnILoadThatOpensAndACommModuleAsFcm()
         Using iLoad As New StandIn("/dev/ttyUSB71"), fcm As New StandIn("/dev/ttyUSB72", comm:="FCM100")
-            UseEnumSwitch()
+            Ui.UseEnumSwitch()
             Dim devices As clsLsDevices = clsLsDevices.Instance
             devices.RefreshPortList()
             Assert.Equal(clsLsDevice.Enum_LsDevice.iLoad, devices.Find(iLoad.Port).ComPortType)
