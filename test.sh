@@ -5,7 +5,7 @@ set -euo pipefail
 cd "$(dirname "$0")"
 if [ "${1:-}" != "--run" ]; then
   dotnet build LoadVUE-MFG.sln -nologo -v q -clp:ErrorsOnly
-  stubs/native/build.sh 002_LoadVUE/src/bin/Debug/net48 tests/LoadVUE.Tests/bin/Debug/net48
+  stubs/native/build.sh 002_LoadVUE/src/bin/Debug/net48 tests/LoadVUE.Tests/bin/Debug/net48 tests/LvMfgUserControls.Tests/bin/Debug/net48
   exec xvfb-run -a -s "-screen 0 1400x900x24" "$0" --run
 fi
 # Mono's forms are activated only by a window manager.
@@ -18,7 +18,8 @@ packages=$(dotnet nuget locals global-packages -l | sed 's/^global-packages: //'
 runner="$packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
 status=0; total=0; failed=0; skipped=0
 for dll in tests/*/bin/Debug/net48/*.Tests.dll; do
-  out=$(mono "$runner" "$dll" 2>&1) || status=1
+  # No shadow copies: the native stand-ins lie beside the test DLLs.
+  out=$(mono "$runner" "$dll" -noshadow 2>&1) || status=1
   echo "$out"
   line=$(echo "$out" | grep -E 'Total: [0-9]+' | tail -1)
   [ -n "$line" ] || { status=1; continue; }

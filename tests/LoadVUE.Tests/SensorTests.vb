@@ -2,7 +2,7 @@ Public Class ScanTests
     <Fact>
     Public Sub ScanListsAnILoadThatOpensAndACommModuleAsFcm()
         Using iLoad As New StandIn("/dev/ttyUSB71"), fcm As New StandIn("/dev/ttyUSB72", comm:="FCM100")
-            Ui.UseEnumSwitch()
+            CommandLine("/UseEnum")
             Dim devices As clsLsDevices = clsLsDevices.Instance
             devices.RefreshPortList()
             Assert.Equal(clsLsDevice.Enum_LsDevice.iLoad, devices.Find(iLoad.Port).ComPortType)

@@ -5,8 +5,8 @@ Public Class StartUpTests
     <Fact>
     Public Sub SplashScansThenTheChoiceOpensEachWindowInTurnUntilOneIsClosed()
         CalDataSetTests.DeleteIniFile()
-        Ui.UseEnumSwitch()
-        Ui.FreshStart()
+        CommandLine("/UseEnum")
+        FreshStart()
         Dim scanned As New List(Of String)
         Dim probes As New List(Of String)
         Dim probe As clsLsDevices.PortScanningEventHandler = Sub(port, baud) probes.Add(port & " " & baud)
@@ -38,8 +38,8 @@ Public Class StartUpTests
 
     <Fact>
     Public Sub WithNoSensorCancelEndsTheProgram()
-        Ui.UseEnumSwitch()
-        Ui.FreshStart()
+        CommandLine("/UseEnum")
+        FreshStart()
         Using person As New Ui(
                   Sub(window, name)
                       If name.StartsWith("No loadcells") Then Ui.Press(window, "Cancel")

@@ -1,11 +1,9 @@
-Imports System.Collections.ObjectModel
 Imports System.Reflection
 Imports System.Windows.Forms
-Imports Microsoft.VisualBasic.ApplicationServices
 
 ''' <summary>
 ''' Acts as the person at the screen: a timer on the test's thread hands each open window (message
-''' boxes too) to the test's step while the program's own message loops run.
+''' and input boxes too) to the test's step while the program's own message loops run.
 ''' </summary>
 Friend NotInheritable Class Ui
     Implements IDisposable
@@ -40,8 +38,10 @@ Friend NotInheritable Class Ui
     End Sub
 
     Private Shared Function WindowName(ByVal f As Form) As String
+        ' A message box's text, an input box's caption, or a form's class.
         Dim text As FieldInfo = f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
-        Return If(text Is Nothing, f.GetType().Name, CStr(text.GetValue(f)))
+        If text IsNot Nothing Then Return CStr(text.GetValue(f))
+        Return If(f.GetType() Is GetType(Form), f.Text, f.GetType().Name)
     End Function
 
     ''' <summary>Presses a message box's button.</summary>
@@ -53,19 +53,14 @@ Friend NotInheritable Class Ui
         _timer.Dispose()
     End Sub
 
-    ''' <summary>The program's own /UseEnum switch, as the README's start command passes it.</summary>
-    Public Shared Sub UseEnumSwitch()
-        GetType(ConsoleApplicationBase).GetProperty("InternalCommandLine", BindingFlags.Instance Or BindingFlags.NonPublic) _
-            .SetValue(LoadVUE.My.MyProject.Application, New ReadOnlyCollection(Of String)({"/UseEnum"}), Nothing)
+    ''' <summary>Types into an input box and presses OK.</summary>
+    Public Shared Sub Type(ByVal box As Form, ByVal text As String)
+        box.Controls.OfType(Of TextBox)().First().Text = text
+        Press(box, "OK")
     End Sub
 
-    ''' <summary>
-    ''' As at start-up: no device list yet (the next clsLsDevices.Instance scans) and new default
-    ''' instances of the dialogs that Main shows.
-    ''' </summary>
-    Public Shared Sub FreshStart()
-        GetType(clsLsDevices).GetField("instance_", BindingFlags.Static Or BindingFlags.NonPublic).SetValue(Nothing, Nothing)
-        LoadVUE.My.MyProject.Forms.frmSplash = Nothing
-        LoadVUE.My.MyProject.Forms.frmSelectInterface = Nothing
+    ''' <summary>Calls a control's protected On... method, as the control does on the user's action.</summary>
+    Public Shared Sub Raise(ByVal control As Object, ByVal onEvent As String)
+        control.GetType().GetMethod(onEvent, BindingFlags.Instance Or BindingFlags.NonPublic, Nothing, {GetType(EventArgs)}, Nothing).Invoke(control, {EventArgs.Empty})
     End Sub
 End Class
