@@ -3,7 +3,7 @@ Imports System.IO
 ''' <summary>
 ''' Runs the sensor stand-in on a port name of its own for one test.
 ''' </summary>
-Friend NotInheritable Class StandIn
+Public NotInheritable Class StandIn
     Implements IDisposable
 
     Public ReadOnly Port As String

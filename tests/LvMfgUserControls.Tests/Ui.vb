@@ -8,8 +8,10 @@ Imports System.Windows.Forms
 Friend NotInheritable Class Ui
     Implements IDisposable
 
-    ''' <summary>Each window met, in order: a form's class name, or a message box's text.</summary>
+    ''' <summary>Each window met, in order: a form's class name, a message box's text or an input box's caption.</summary>
     Public ReadOnly Seen As New List(Of String)
+    ''' <summary>The message and input boxes among them.</summary>
+    Public ReadOnly Boxes As New List(Of String)
     Private ReadOnly _timer As New Timer With {.Interval = 100}
     Private ReadOnly _known As New Dictionary(Of Form, Date)
     Private ReadOnly _acted As New List(Of Form)
@@ -27,6 +29,7 @@ Friend NotInheritable Class Ui
                     ' Seen now, acted on half a second later, once the window has settled.
                     _known.Add(top, Now)
                     Seen.Add(WindowName(top))
+                    If IsBox(top) Then Boxes.Add(WindowName(top))
                 ElseIf Not _acted.Contains(top) AndAlso (Now - _known(top)).TotalMilliseconds > 500 Then
                     _acted.Add(top)
                     Dim name As String = WindowName(top)
@@ -44,8 +47,13 @@ Friend NotInheritable Class Ui
         Return If(f.GetType() Is GetType(Form), f.Text, f.GetType().Name)
     End Function
 
-    ''' <summary>Presses a message box's button.</summary>
+    Private Shared Function IsBox(ByVal f As Form) As Boolean
+        Return f.GetType() Is GetType(Form) OrElse f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic) IsNot Nothing
+    End Function
+
+    ''' <summary>Presses a message box's button; other windows are left alone.</summary>
     Public Shared Sub Press(ByVal box As Form, ByVal button As String)
+        If Not IsBox(box) Then Return
         box.Controls.OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = button).PerformClick()
     End Sub
 
