@@ -31,6 +31,12 @@ Public Class ScannedSensor
         cal.WriteCalDataSetToIniFile()
     End Sub
 
+    ''' <summary>Chooses the stand-in's port in a window's port list, as the person at it does.</summary>
+    Public Sub ChoosePort(ByVal ports As ComboBox)
+        ports.SelectedItem = StandIn.Port
+        Ui.Raise(ports, "OnSelectionChangeCommitted")
+    End Sub
+
     Public Shared Function ReadButton(ByVal grid As calibrateUserControl, ByVal row As Integer) As Button
         Return CType(grid.Controls.Find("cmdRead" & row, True).Single(), Button)
     End Function
@@ -53,8 +59,7 @@ Public Class CalibrateWindowTests
     Private Function OpenWindow() As frmCalibrateSensor
         Dim form As New frmCalibrateSensor
         form.Show()
-        form.cmbPort.SelectedItem = _sensor.StandIn.Port
-        Ui.Raise(form.cmbPort, "OnSelectionChangeCommitted")
+        _sensor.ChoosePort(form.cmbPort)
         Return form
     End Function
 
@@ -209,8 +214,7 @@ Public Class VerifyWindowTests
         Using form As New frmVerifyDigitalSensor,
               person As New Ui(Sub(box, name) Ui.Press(box, If(name = "Ok to clear load entries?", "No", "OK")))
             form.Show()
-            form.cmbPort.SelectedItem = _sensor.StandIn.Port
-            Ui.Raise(form.cmbPort, "OnSelectionChangeCommitted")
+            _sensor.ChoosePort(form.cmbPort)
             form.cmdLoadLastCal.PerformClick()
             Assert.NotEqual("", form.dgvCalibrate.Rows(3).Cells(4).Value)
             form.cmbCurveFitMethod.SelectedIndex = 2
