@@ -77,7 +77,7 @@ Module SensorStandIn
         tcgetattr(slave, termios)
         cfmakeraw(termios)
         tcsetattr(slave, 0, termios)
-        If File.Exists(portName) Then File.Delete(portName)
+        File.Delete(portName) ' also a link left behind by an earlier run
         If symlink(slaveName, portName) <> 0 Then
             Console.Error.WriteLine("cannot link " & portName & " (error " & Marshal.GetLastWin32Error() & ")")
             Return 1
