@@ -31,12 +31,12 @@ esac
 [ -f "$load" ] || echo 0 > "$load"
 mono stubs/SensorStandIn/bin/Debug/net48/SensorStandIn.exe --port "$port" --firmware "$line" --load "$load" "${comm[@]}" &
 sensor=$!
-trap 'kill $sensor 2>/dev/null; rm -f "$port"' EXIT
+wm=
+trap 'kill $sensor $wm 2>/dev/null; rm -f "$port"' EXIT
 for _ in $(seq 50); do [ -e "$port" ] && break; sleep 0.2; done
 if ! xprop -root _NET_SUPPORTING_WM_CHECK 2>/dev/null | grep -q "window id"; then
   openbox >/dev/null 2>&1 &
   wm=$!
-  trap 'kill $sensor $wm 2>/dev/null; rm -f "$port"' EXIT
 fi
 echo "Sensor stand-in on $port, firmware line \"$line\"; applied load: $load"
 FONTCONFIG_FILE="$PWD/stubs/fonts/fonts.conf" LD_PRELOAD="$PWD/$out/libptyioctl.so" MONO_IOMAP=all mono "$out/LoadVUE.exe" /UseEnum "$@"

@@ -17,15 +17,16 @@ export FONTCONFIG_FILE="$PWD/stubs/fonts/fonts.conf"
 packages=$(dotnet nuget locals global-packages -l | sed 's/^global-packages: //')
 runner="$packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
 status=0; total=0; failed=0; skipped=0
+count() { echo "$line" | sed -E "s/.*$1: ([0-9]+).*/\1/"; }  # a figure of the runner's summary line
 for dll in tests/*/bin/Debug/net48/*.Tests.dll; do
   # No shadow copies: the native stand-ins lie beside the test DLLs.
   out=$(mono "$runner" "$dll" -noshadow 2>&1) || status=1
   echo "$out"
   line=$(echo "$out" | grep -E 'Total: [0-9]+' | tail -1)
   [ -n "$line" ] || { status=1; continue; }
-  total=$((total + $(echo "$line" | sed -E 's/.*Total: ([0-9]+).*/\1/')))
-  failed=$((failed + $(echo "$line" | sed -E 's/.*Errors: ([0-9]+).*/\1/') + $(echo "$line" | sed -E 's/.*Failed: ([0-9]+).*/\1/')))
-  skipped=$((skipped + $(echo "$line" | sed -E 's/.*Skipped: ([0-9]+).*/\1/')))
+  total=$((total + $(count Total)))
+  failed=$((failed + $(count Errors) + $(count Failed)))
+  skipped=$((skipped + $(count Skipped)))
 done
 echo "$((total - failed - skipped)) passed, $failed failed, $skipped skipped"
 exit $status
