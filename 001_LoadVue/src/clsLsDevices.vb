@@ -107,6 +107,8 @@ Public Class clsLsDevices
 
         lsDevices_.Clear()
 
+        devices.Dispose()
+        searcher.Dispose()
         'Check if the device is a serial device
         query = New System.Management.ObjectQuery("SELECT * FROM Win32_PNPEntity")
         scope = New System.Management.ManagementScope
@@ -142,6 +144,8 @@ Public Class clsLsDevices
 
             End Try
         Next
+        devices.Dispose()
+        searcher.Dispose()
 
     End Sub
 
@@ -155,27 +159,28 @@ Public Class clsLsDevices
         For Each comPort As String In System.IO.Ports.SerialPort.GetPortNames
             Try
                 ' If the FTDIBUS key is absent, the next line throws and this port is skipped. The
-                ' key is reopened for every port.
-                Dim ftdiRegKey As RegistryKey = My.Computer.Registry.LocalMachine.OpenSubKey("SYSTEM\CurrentControlSet\Enum\FTDIBUS")
-                Dim devices() As String = ftdiRegKey.GetSubKeyNames()
+                ' key is reopened for every port and closed again after it.
+                Using ftdiRegKey As RegistryKey = My.Computer.Registry.LocalMachine.OpenSubKey("SYSTEM\CurrentControlSet\Enum\FTDIBUS")
+                    Dim devices() As String = ftdiRegKey.GetSubKeyNames()
 
-                For Each devName In devices
-                    If devName.StartsWith("VID_0403+PID_6001") Then
-                        ' Only instance "0000" under each matching device key is checked.
-                        Dim parameterStr As String = "HKEY_LOCAL_MACHINE\SYSTEM\CurrentControlSet\Enum\FTDIBUS\" & devName & "\0000\Device Parameters"
-                        Dim val As Object = My.Computer.Registry.GetValue(parameterStr, "PortName", Nothing)
-                        If Not val Is Nothing Then
-                            ' The = test ignores case because of Option Compare Text.
-                            If CType(val, String) = comPort Then
-                                DetectFtdiWidgetType(comPort, ftdiBaud, lsDevType)
-                                Select Case lsDevType
-                                    Case clsLsDevice.Enum_LsDevice.FCM, clsLsDevice.Enum_LsDevice.iLoad
-                                        lsDevices_.Add(New clsLsFcmCalibrate(comPort, ftdiBaud, lsDevType, ftdiVidPid_))
-                                End Select
+                    For Each devName In devices
+                        If devName.StartsWith("VID_0403+PID_6001") Then
+                            ' Only instance "0000" under each matching device key is checked.
+                            Dim parameterStr As String = "HKEY_LOCAL_MACHINE\SYSTEM\CurrentControlSet\Enum\FTDIBUS\" & devName & "\0000\Device Parameters"
+                            Dim val As Object = My.Computer.Registry.GetValue(parameterStr, "PortName", Nothing)
+                            If Not val Is Nothing Then
+                                ' The = test ignores case because of Option Compare Text.
+                                If CType(val, String) = comPort Then
+                                    DetectFtdiWidgetType(comPort, ftdiBaud, lsDevType)
+                                    Select Case lsDevType
+                                        Case clsLsDevice.Enum_LsDevice.FCM, clsLsDevice.Enum_LsDevice.iLoad
+                                            lsDevices_.Add(New clsLsFcmCalibrate(comPort, ftdiBaud, lsDevType, ftdiVidPid_))
+                                    End Select
+                                End If
                             End If
                         End If
-                    End If
-                Next
+                    Next
+                End Using
             Catch ex As Exception
 
             End Try

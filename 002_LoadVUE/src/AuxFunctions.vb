@@ -84,6 +84,9 @@ Module AuxFunctions
 
         sign = CShort(IIf(inputValue <= 0, 0, 1))
         inputValue = Math.Abs(inputValue)
+        ' Zero has no logarithm: it takes the smallest exponent and a clear significand, which
+        ' IEEEDecimalToDouble reads back as 2^-127.
+        If inputValue = 0 Then Return "0000000000"
 
         'calculate exponent
         negativeExponent = CLng(Int(Math.Log(inputValue) / Math.Log(2)))

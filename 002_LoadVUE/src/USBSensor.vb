@@ -57,6 +57,7 @@ Public Class USBSensor
         Dim k1 As Double
         Dim n0 As Double
         Dim n1 As Double
+        Dim n2 As Double
         Dim p0 As Double
         Dim p1 As Double
     End Structure
@@ -545,9 +546,9 @@ Public Class USBSensor
 
                 If sFromSensor.Length Then
                     sb.AppendLine("SN2" & Space(1) & sFromSensor)
-                    _burntCoeff.n1 = Val(sFromSensor)
+                    _burntCoeff.n2 = Val(sFromSensor)
                 Else
-                    _burntCoeff.n1 = 0.0#
+                    _burntCoeff.n2 = 0.0#
                 End If
 
                 sFromSensor = ReadBurntValue("SK0" & ControlChars.Cr, String.Empty)
@@ -965,7 +966,7 @@ Public Class USBSensor
         System.Threading.Thread.Sleep(100)
         ' get the response
 
-        Return Mid(thisPort.ReadTo(ControlChars.CrLf), 1, Len(strToWrite) - 1)
+        Return thisPort.ReadTo(ControlChars.CrLf)
     End Function
 
 #End Region
@@ -1097,7 +1098,12 @@ Public Class USBSensor
                     End If
                 Catch ex As Exception
                 Finally
-                    SerialPortSlowWrite(_o0w1)
+                    ' As below, a write failure, such as on a port StopQuery closed, cannot escape
+                    ' the event handler.
+                    Try
+                        SerialPortSlowWrite(_o0w1)
+                    Catch ex As Exception
+                    End Try
                 End Try
 
             Case ENUM_QUERY_TYPE.loadFromCounts

@@ -317,7 +317,7 @@ Public Class clsCalDataSet
                 _qFitAll = New LvQuadraticFit(xData, yData, sensorCapacity)
                 _qFitAll.Fit()
                 ' IsStatComputed becomes True once the linear and quadratic fits succeed, before
-                ' the remaining fits run.
+                ' the remaining fits run, and False again if a later step throws.
                 _isStatComputed = True
 
                 _cFitAll = New LvCubicFit(xData, yData, sensorCapacity)
@@ -402,12 +402,12 @@ Public Class clsCalDataSet
                 _spline2Way.Fit()
 
                 ' A failure here does not fail the computation. If the constructor throws,
-                ' _pwl2Way keeps whatever it held before.
+                ' _pwl2Way is left empty, so no earlier fit stands in for it.
                 Try
                     _pwl2Way = New LvPwl2Way(_cc, _appliedLoad, sensorCapacity)
                     _pwl2Way.Fit()
                 Catch ex As Exception
-                    'Do nothing
+                    _pwl2Way = Nothing
                 End Try
             Else
                 'one way loading. Assign the All set to the Up Only curve fit
@@ -462,6 +462,7 @@ Public Class clsCalDataSet
             End If
             Return _isStatComputed
         Catch ex As Exception
+            _isStatComputed = False
             Return False
         End Try
     End Function
@@ -486,7 +487,7 @@ Public Class clsCalDataSet
     Public Function WriteCalDataSetToIniFile() As Boolean
         Dim loadIni As New LvIniFile
         Dim sectionName As String
-        Dim count As UInt16
+        Dim count As Integer
         Dim nPoint As UInt16
         sectionName = String.Format("{0}__{1}__Calibration", _sensorName, _outputType.ToString)
         loadIni.Section = sectionName

@@ -77,13 +77,11 @@ Public Class clsVoltageSensor
 
             Try
                 v = ReadAi0Volts()
+                ' A failed read throws past this line, so it never enters the average.
+                voltsAvg.NewValue(v)
             Catch
-                ' A failed read is stored as -99 and enters the average like any other reading.
-                v = -99
 
             End Try
-
-            voltsAvg.NewValue(v)
 
             System.Threading.Thread.Sleep(1)
         End While
@@ -109,5 +107,12 @@ Public Class clsVoltageSensor
         Return voltsAvg.Average
 
     End Function
+
+    ''' <summary>
+    ''' Stops the sampling thread; the owner calls it when done with the sensor.
+    ''' </summary>
+    Public Sub Close()
+        backgroundworker1.CancelAsync()
+    End Sub
 
 End Class

@@ -14,7 +14,7 @@ Public Class frmCalibrateSensor
     Private WithEvents _sensor As USBSensor
     Private myPorts_ As Dictionary(Of String, String) = New Dictionary(Of String, String)
     Private isOperating_ As Boolean
-    Private capacityInLb_ As UInt16
+    Private capacityInLb_ As Double
     Private _currentCalSet As clsCalDataSet
     Private _dbCalSets As List(Of clsCalDataSet) = New List(Of clsCalDataSet)
     Private _localCalSets As List(Of clsCalDataSet) = New List(Of clsCalDataSet)
@@ -513,9 +513,13 @@ Public Class frmCalibrateSensor
     Private Sub cmdBurnCapacity_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdBurnCapacity.Click
         If MsgBox("Ok to burn load capacity?", MsgBoxStyle.OkCancel Or MsgBoxStyle.Question) = MsgBoxResult.Ok Then
             ' Convert.ToUInt16 accepts only whole numbers from 0 to 65535. The box allows six
-            ' characters, so 999999 can be typed but throws here.
-            txtCapacity.Text = Convert.ToString(_sensor.BurnLoadCapacity(Convert.ToUInt16(txtCapacity.Text)))
-            ShowStatusMessage(txtCapacity.Text & " written to sensor.")
+            ' characters, so 999999 can be typed; it is refused in the status bar and not burnt.
+            Try
+                txtCapacity.Text = Convert.ToString(_sensor.BurnLoadCapacity(Convert.ToUInt16(txtCapacity.Text)))
+                ShowStatusMessage(txtCapacity.Text & " written to sensor.")
+            Catch ex As Exception
+                ShowStatusMessage(ex.Message, True)
+            End Try
             ShowStatusMessage()
         End If
     End Sub

@@ -52,6 +52,8 @@ Public Class frmSplash
         Catch ex As Exception
             MsgBox("Fatal error encountered. Program aborting..." & vbNewLine & ex.Message)
         End Try
+        ' Later rescans, such as Reconnect, run after this form has closed.
+        RemoveHandler clsLsDevices.PortScanning, AddressOf gLsDevices__PortScanning
     End Sub
 
 End Class

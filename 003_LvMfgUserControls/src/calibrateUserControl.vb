@@ -865,9 +865,9 @@ Partial Public Class calibrateUserControl
     Private Sub mnuSetWaitTime_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuSetWaitTime.Click
         Dim s As String = InputBox("Enter wait time in seconds:", "LoadVUE-MFG", _waitTimeSec.ToString("0")).Trim
         If s.Length = 0 Then Exit Sub
-        ' Negative replies become 0. Fractional seconds are rounded when stored in the UShort
-        ' field. A Cancel or blank reply keeps the current wait.
-        _waitTimeSec = Math.Max(0, Val(s))
+        ' Negative replies become 0 and replies above 65535 become 65535. Fractional seconds are
+        ' rounded when stored in the UShort field. A Cancel or blank reply keeps the current wait.
+        _waitTimeSec = Math.Min(UShort.MaxValue, Math.Max(0, Val(s)))
     End Sub
 
 End Class

@@ -87,7 +87,7 @@ Public Class LvCubicSpline2Way
     End Function
     ''' <summary>
     ''' Any direction other than XGoingUp uses the unloading curve. Before Fit, or on any error, a
-    ''' message is shown and 0 is returned.
+    ''' message is shown and the error goes on to the caller.
     ''' </summary>
     Public Overloads Function y(ByVal x As Double, ByVal direction As Enum_CurveToUse) As Double
         Try
@@ -99,6 +99,7 @@ Public Class LvCubicSpline2Way
             End Select
         Catch ex As Exception
             MsgBox(ex.Message)
+            Throw
         End Try
 
     End Function

@@ -119,8 +119,10 @@ Public Class LvPwl2Way
           Return _imDownOnly.Interpolate(x)
       End Select
     Catch ex As Exception   'had a case where we didn not have enough points so we could not interpolate
-      ' After the message the function returns 0, the default Double.
+      ' After the message the error goes on to the caller, as the one-way fits' y does, so no 0
+      ' is taken for a reading.
       MsgBox(ex.Message)
+      Throw
     End Try
   End Function
 

@@ -42,6 +42,9 @@ Public Class CalDataSetTests
         Assert.Equal("Tension", back.LoadDirection)
         Assert.InRange((Now - back.CalDate).TotalSeconds, 0, 60)
         Assert.Null(clsCalDataSet.ReadCalDataSetFromIniFile("RT-2", Enum_SENSOR_OUTPUT.Digital))
+        ' A run with no points is saved too, and reads back as none.
+        Assert.True(New clsCalDataSet("RT-3", Enum_SENSOR_OUTPUT.Digital).WriteCalDataSetToIniFile())
+        Assert.Null(clsCalDataSet.ReadCalDataSetFromIniFile("RT-3", Enum_SENSOR_OUTPUT.Digital))
     End Sub
 
     <Fact>

@@ -67,6 +67,35 @@ Public Class UsbSensorTests
         End Using
     End Sub
 
+    ''' <summary>A sensor whose port stays open, for the calls that do not open it themselves.</summary>
+    Private Class OpenedSensor
+        Inherits USBSensor
+        Public Sub New(ByVal port As String)
+            MyBase.New(port, 9600)
+            TryOpen()
+        End Sub
+    End Class
+
+    <Fact>
+    Public Sub BurntValuesReadBackWholeAndUnderTheirOwnNames()
+        Using standIn As New StandIn("/dev/ttyUSB77")
+            Dim sensor As New OpenedSensor(standIn.Port)
+            Assert.Equal("SN0001", sensor.ReadBurntValue("SS1" & vbCr))
+            sensor.Close()
+            sensor.BurnN0N1(1.5, 2.5, 3.5, 0)
+            sensor.ReadBurntCoefficients()
+            Assert.Equal(1.5, sensor.BurntCoeff.n0)
+            Assert.Equal(2.5, sensor.BurntCoeff.n1)
+            Assert.Equal(3.5, sensor.BurntCoeff.n2)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CoefficientHexReadsBackIncludingZero()
+        Assert.Equal(-2.5, IEEEDecimalToDouble(DoubleToIEEE754HexString(-2.5)))
+        Assert.Equal(0.0, IEEEDecimalToDouble(DoubleToIEEE754HexString(0)), 15)
+    End Sub
+
     Private Shared Function E(ByVal value As Double) As String
         Return Format(value, "0.0000000E0")
     End Function
@@ -107,5 +136,16 @@ Public Class UsbSensorTests
                 Assert.Contains(line, report)
             Next
         End Using
+    End Sub
+End Class
+
+Public Class VoltageSensorTests
+    <Fact>
+    Public Sub FailedReadsStayOutOfTheAverage()
+        ' The analog input's DLL is not on this machine, so every read fails.
+        Dim sensor As New clsVoltageSensor()
+        Threading.Thread.Sleep(200)
+        Assert.Equal(0.0, sensor.GetCurrentVoltageReading())
+        sensor.Close()
     End Sub
 End Class

@@ -138,8 +138,12 @@ Public Class CalibrateWindowTests
             form.txtSensorId.Text = "LC-7"
             form.cmdBurnName.PerformClick()
             Assert.Equal("LC-7", form.txtSensorId.Text)
-            form.txtCapacity.Text = "12x"
-            Assert.Throws(Of FormatException)(Sub() form.cmdBurnCapacity.PerformClick())
+            ' Refused in the status bar and not burnt; above 65535 the typing itself once crashed.
+            For Each refused As String In {"12x", "70000"}
+                form.txtCapacity.Text = refused
+                form.cmdBurnCapacity.PerformClick()
+                Assert.Equal(refused, form.txtCapacity.Text)
+            Next
             form.txtCapacity.Text = "750"
             form.cmdBurnCapacity.PerformClick()
             Dim sensor As New USBSensor(_sensor.StandIn.Port, 9600)
