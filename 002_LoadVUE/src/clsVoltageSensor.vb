@@ -73,8 +73,6 @@ Public Class clsVoltageSensor
                 Return
             End If
 
-            v = -99
-
             Try
                 v = ReadAi0Volts()
                 ' A failed read throws past this line, so it never enters the average.
