@@ -17,9 +17,9 @@ while [ $# -gt 0 ]; do
     *) break ;;
   esac
 done
-dotnet build 002_LoadVUE/src/LoadVUE.vbproj -nologo -v q -clp:ErrorsOnly >/dev/null
+dotnet build LoadVUE/LoadVUE.vbproj -nologo -v q -clp:ErrorsOnly >/dev/null
 dotnet build stubs/SensorStandIn/SensorStandIn.vbproj -nologo -v q -clp:ErrorsOnly >/dev/null
-out=002_LoadVUE/src/bin/Debug/net48
+out=LoadVUE/bin/Debug/net48
 stubs/native/build.sh "$out"
 case "$firmware" in
   production) line="iLoad" ;;

@@ -5,7 +5,7 @@ set -euo pipefail
 cd "$(dirname "$0")"
 if [ "${1:-}" != "--run" ]; then
   dotnet build LoadVUE-MFG.sln -nologo -v q -clp:ErrorsOnly
-  stubs/native/build.sh 002_LoadVUE/src/bin/Debug/net48 tests/LoadVUE.Tests/bin/Debug/net48 tests/LvMfgUserControls.Tests/bin/Debug/net48
+  stubs/native/build.sh LoadVUE/bin/Debug/net48 tests/LoadVUE.Tests/bin/Debug/net48 tests/LvMfgUserControls.Tests/bin/Debug/net48
   exec xvfb-run -a -s "-screen 0 1400x900x24" "$0" --run
 fi
 # Mono's forms are activated only by a window manager.
