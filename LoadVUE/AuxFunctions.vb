@@ -73,7 +73,7 @@ Module AuxFunctions
     Public Function DoubleToIEEE754HexString(ByVal inputValue As Double) As String
         Dim sign As Int16
         Dim exponent As Int16
-        Dim negativeExponent As Int64
+        Dim unbiasedExponent As Int64
         Dim index As Int64
         Dim arrayIndex As Int64
         Dim outPutString As String
@@ -89,13 +89,13 @@ Module AuxFunctions
         If inputValue = 0 Then Return "0000000000"
 
         'calculate exponent
-        negativeExponent = CLng(Int(Math.Log(inputValue) / Math.Log(2)))
-        exponent = negativeExponent + 127
-        If negativeExponent > Math.Log(inputValue) / Math.Log(2) Then
-            negativeExponent -= 1
+        unbiasedExponent = CLng(Int(Math.Log(inputValue) / Math.Log(2)))
+        exponent = unbiasedExponent + 127
+        If unbiasedExponent > Math.Log(inputValue) / Math.Log(2) Then
+            unbiasedExponent -= 1
         End If
 
-        significand = inputValue / (Math.Pow(2, negativeExponent))
+        significand = inputValue / (Math.Pow(2, unbiasedExponent))
         For index = 0 To 31
             ' Greedy binary expansion, where bit index carries 2^-index. Bit 0 is the leading 1 of
             ' a significand in [1, 2).

@@ -120,7 +120,7 @@ Public Class USBSensor
     ''' block on a retry dialog.
     ''' </summary>
     Public Sub New(ByVal portName As String, ByVal baudRate As Integer)
-        Dim ff As String
+        Dim reply As String
         Dim inif As New LvIniFile
         inif.Section = "UsbDirectOptions"
         portName_ = portName
@@ -166,14 +166,14 @@ Public Class USBSensor
             ' so a line holding ids of several kinds takes the first.
             While True
                 Try
-                    ff = thisPort.ReadTo(ControlChars.Cr).Trim
+                    reply = thisPort.ReadTo(ControlChars.Cr).Trim
                 Catch ex As Exception
                     Exit While
                 End Try
                 ' could be DQ4000
-                If ff.Contains("DQ4000") Then
+                If reply.Contains("DQ4000") Then
                     _firmware = ENUM_FIRMWARE_VERSION.DQ4000
-                    _firmwareVersion = ff
+                    _firmwareVersion = reply
                     Exit While
                 End If
                 ' Settings hold ';'-separated id fragments; RemoveEmptyEntries drops the empty
@@ -181,9 +181,9 @@ Public Class USBSensor
                 Dim a() As String = My.Settings.v7H_id.Split(";".ToCharArray, StringSplitOptions.RemoveEmptyEntries)
                 'could be v7H firmware
                 For Each s As String In a
-                    If ff.Contains(s) Then
+                    If reply.Contains(s) Then
                         _firmware = ENUM_FIRMWARE_VERSION.v7H
-                        _firmwareVersion = ff
+                        _firmwareVersion = reply
                         Exit While
                     End If
                 Next
@@ -191,9 +191,9 @@ Public Class USBSensor
                 a = My.Settings.v9APWL_id.Split(";".ToCharArray, StringSplitOptions.RemoveEmptyEntries)
                 'could be v9APWL firmware
                 For Each s As String In a
-                    If ff.Contains(s) Then
+                    If reply.Contains(s) Then
                         _firmware = ENUM_FIRMWARE_VERSION.v9APWL
-                        _firmwareVersion = ff
+                        _firmwareVersion = reply
                         _o0s1 = "S" & vbCr
                         _o0w1 = "W" & vbCr
                         ' Consumes the rest of the reply up to the next LF so it does not reach
@@ -207,9 +207,9 @@ Public Class USBSensor
                 a = My.Settings.v8D_id.Split(";".ToCharArray, StringSplitOptions.RemoveEmptyEntries)
                 For Each s As String In a
                     'is  v8D firmware
-                    If ff.Contains(s) Then
+                    If reply.Contains(s) Then
                         _firmware = ENUM_FIRMWARE_VERSION.v8D
-                        _firmwareVersion = ff
+                        _firmwareVersion = reply
                         _o0s1 = "S" & vbCr
                         _o0w1 = "W" & vbCr
                         ' "U354" is sent and its reply consumed through LF before leaving the
@@ -223,9 +223,9 @@ Public Class USBSensor
                 a = My.Settings.v9C_id.Split(";".ToCharArray, StringSplitOptions.RemoveEmptyEntries)
                 For Each s As String In a
                     'is  a v9C firmware
-                    If ff.Contains(s) Then
+                    If reply.Contains(s) Then
                         _firmware = ENUM_FIRMWARE_VERSION.v9C
-                        _firmwareVersion = ff
+                        _firmwareVersion = reply
                         _o0s1 = "S" & vbCr
                         _o0w1 = "W" & vbCr
                         SerialPortSlowWrite("U354" & vbCr)
@@ -237,9 +237,9 @@ Public Class USBSensor
                 a = My.Settings.v9E_id.Split(";".ToCharArray, StringSplitOptions.RemoveEmptyEntries)
                 For Each s As String In a
                     'is  a v9E firmware
-                    If ff.Contains(s) Then
+                    If reply.Contains(s) Then
                         _firmware = ENUM_FIRMWARE_VERSION.v9E
-                        _firmwareVersion = ff
+                        _firmwareVersion = reply
                         _o0s1 = "S" & vbCr
                         _o0w1 = "W" & vbCr
                         SerialPortSlowWrite("U354" & vbCr)
@@ -251,9 +251,9 @@ Public Class USBSensor
                 a = My.Settings.vCSD1_id.Split(";".ToCharArray, StringSplitOptions.RemoveEmptyEntries)
                 For Each s As String In a
                     'is  a vCSD firmware
-                    If ff.Contains(s) Then
+                    If reply.Contains(s) Then
                         _firmware = ENUM_FIRMWARE_VERSION.vCSD
-                        _firmwareVersion = ff
+                        _firmwareVersion = reply
                         Exit While
                     End If
                 Next
@@ -261,9 +261,9 @@ Public Class USBSensor
                 a = My.Settings.vProdU_id.Split(";".ToCharArray, StringSplitOptions.RemoveEmptyEntries)
                 For Each s As String In a
                     'is  a production universal firmware
-                    If ff.Contains(s) Then
+                    If reply.Contains(s) Then
                         _firmware = ENUM_FIRMWARE_VERSION.productionUniversal
-                        _firmwareVersion = ff
+                        _firmwareVersion = reply
                         Exit While
                     End If
                 Next
@@ -276,36 +276,36 @@ Public Class USBSensor
             'get serial number and sku
             If _firmware <> ENUM_FIRMWARE_VERSION.DQ4000 Then
                 SerialPortSlowWrite("SS1" & vbCr) ' get sensor id
-                ff = thisPort.ReadTo(ControlChars.Cr).Trim
+                reply = thisPort.ReadTo(ControlChars.Cr).Trim
                 thisPort.DiscardInBuffer()
                 ' An empty reply, or one starting with "??", is stored as "Unknown". These ReadTo
                 ' calls are not guarded: a timeout ends the constructor with an exception after
                 ' Finally closes the port.
-                If Len(ff) = 0 OrElse ff.StartsWith("??") Then
+                If Len(reply) = 0 OrElse reply.StartsWith("??") Then
                     _sensorName = "Unknown"
                 Else
-                    _sensorName = ff
+                    _sensorName = reply
                 End If
 
                 SerialPortSlowWrite("SS0" & vbCr) ' get sku
-                ff = thisPort.ReadTo(ControlChars.Cr).Trim
+                reply = thisPort.ReadTo(ControlChars.Cr).Trim
                 thisPort.DiscardInBuffer()
-                If Len(ff) = 0 OrElse ff.StartsWith("??") Then
+                If Len(reply) = 0 OrElse reply.StartsWith("??") Then
                     _sku = "Unknown"
                 Else
-                    _sku = ff.Trim
+                    _sku = reply.Trim
                 End If
 
                 'get load capacity
                 SerialPortSlowWrite("SLC" & vbCr) ' get load capacity
-                ff = thisPort.ReadTo(ControlChars.Cr).Trim
+                reply = thisPort.ReadTo(ControlChars.Cr).Trim
                 thisPort.DiscardInBuffer()
-                If Len(ff) = 0 Then
+                If Len(reply) = 0 Then
                     _loadCapacity = 0
                 Else
                     ' Val takes the leading number and ignores the rest, and the Double is rounded
                     ' into the Integer. For example, "500 lb" gives 500 and "abc" gives 0.
-                    _loadCapacity = Val(ff)
+                    _loadCapacity = Val(reply)
                 End If
             End If
 
@@ -632,7 +632,6 @@ Public Class USBSensor
         Dim c2 As String = String.Empty
         Dim c1 As String = String.Empty
         Dim c0 As String = String.Empty
-        Dim dummy As String = String.Empty
         Dim ta As Double
         Dim tavg As Double
         Dim i As UShort
@@ -688,7 +687,7 @@ Public Class USBSensor
                         c3 = Format(csign * calset.CubicFit.Coeff(3), "0.0000000E0")
                         c2 = Format(csign * calset.CubicFit.Coeff(2), "0.0000000E0")
                         c1 = Format(csign * calset.CubicFit.Coeff(1), "0.0000000E0")
-                        dummy = Format(csign * calset.CubicFit.Coeff(0), "0.0000000E0")
+                        c0 = Format(csign * calset.CubicFit.Coeff(0), "0.0000000E0")
 
                     Else
                         ' A quadratic burn on productionUniversal puts a fixed 1.0e-30 in the A
@@ -697,7 +696,7 @@ Public Class USBSensor
                         c3 = "1.0e-30"
                         c2 = Format(csign * calset.QuadraticFit.Coeff(2), "0.0000000E0")
                         c1 = Format(csign * calset.QuadraticFit.Coeff(1), "0.0000000E0")
-                        dummy = Format(csign * calset.QuadraticFit.Coeff(0), "0.0000000E0")
+                        c0 = Format(csign * calset.QuadraticFit.Coeff(0), "0.0000000E0")
 
                     End If
 
@@ -705,14 +704,14 @@ Public Class USBSensor
                         ba.Add("CQA " & c3)
                         ba.Add("CQB " & c2)
                         ba.Add("CQC " & c1)
-                        ba.Add("CQD " & dummy)
+                        ba.Add("CQD " & c0)
                     End If
 
                     If burnTension OrElse burnBoth Then
                         ba.Add("CA2 " & c3)
                         ba.Add("CB2 " & c2)
                         ba.Add("CC2 " & c1)
-                        ba.Add("CD2 " & dummy)
+                        ba.Add("CD2 " & c0)
                     End If
                     ' "CAZ " is added whatever the flags.
                     ba.Add("CAZ ")
@@ -722,7 +721,7 @@ Public Class USBSensor
                         c3 = Format(csign * calset.CubicFit.Coeff(3), "0.0000000E0")
                         c2 = Format(csign * calset.CubicFit.Coeff(2), "0.0000000E0")
                         c1 = Format(csign * calset.CubicFit.Coeff(1), "0.0000000E0")
-                        dummy = Format(csign * calset.CubicFit.Coeff(0), "0.0000000E0")
+                        c0 = Format(csign * calset.CubicFit.Coeff(0), "0.0000000E0")
                         ' v7H sends "CF" or "QF" before the coefficients, while v8D, v9C and v9E
                         ' send it after them. In the quadratic case coefficients 2, 1 and 0 go to
                         ' A, B and C, and D gets 1e-30.
@@ -731,14 +730,14 @@ Public Class USBSensor
                         c3 = Format(csign * calset.QuadraticFit.Coeff(2), "0.0000000E0")
                         c2 = Format(csign * calset.QuadraticFit.Coeff(1), "0.0000000E0")
                         c1 = Format(csign * calset.QuadraticFit.Coeff(0), "0.0000000E0")
-                        dummy = "1e-30"
+                        c0 = "1e-30"
                         ba.Add("QF")
                     End If
 
                     ba.Add("CQA " & c3)
                     ba.Add("CQB " & c2)
                     ba.Add("CQC " & c1)
-                    ba.Add("CQD " & dummy)
+                    ba.Add("CQD " & c0)
 
                 Case ENUM_FIRMWARE_VERSION.v8D, ENUM_FIRMWARE_VERSION.v9E, ENUM_FIRMWARE_VERSION.v9C
 
@@ -747,20 +746,20 @@ Public Class USBSensor
                         c3 = Format(csign * calset.CubicFit.Coeff(3), "0.0000000E0")
                         c2 = Format(csign * calset.CubicFit.Coeff(2), "0.0000000E0")
                         c1 = Format(csign * calset.CubicFit.Coeff(1), "0.0000000E0")
-                        dummy = Format(csign * calset.CubicFit.Coeff(0), "0.0000000E0")
+                        c0 = Format(csign * calset.CubicFit.Coeff(0), "0.0000000E0")
 
                         If burnComp OrElse burnBoth Then
                             ba.Add("CCA " & c3)
                             ba.Add("CCB " & c2)
                             ba.Add("CCC " & c1)
-                            ba.Add("CCD " & dummy)
+                            ba.Add("CCD " & c0)
                         End If
 
                         If burnTension OrElse burnBoth Then
                             ba.Add("TCA " & c3)
                             ba.Add("TCB " & c2)
                             ba.Add("TCC " & c1)
-                            ba.Add("TCD " & dummy)
+                            ba.Add("TCD " & c0)
                         End If
                         ba.Add("CF")
                         ' CC(0) is rounded to a whole number, e.g. 1234.6 gives "1235".
@@ -801,19 +800,19 @@ Public Class USBSensor
                         c3 = Format(csign * calset.CubicFit.Coeff(3), "0.0000000E0")
                         c2 = Format(csign * calset.CubicFit.Coeff(2), "0.0000000E0")
                         c1 = Format(csign * calset.CubicFit.Coeff(1), "0.0000000E0")
-                        dummy = Format(csign * calset.CubicFit.Coeff(0), "0.0000000E0")
+                        c0 = Format(csign * calset.CubicFit.Coeff(0), "0.0000000E0")
                         If burnComp OrElse burnBoth Then
                             ba.Add("CCA " & c3)
                             ba.Add("CCB " & c2)
                             ba.Add("CCC " & c1)
-                            ba.Add("CCD " & dummy)
+                            ba.Add("CCD " & c0)
                         End If
 
                         If burnTension OrElse burnBoth Then
                             ba.Add("TCA " & c3)
                             ba.Add("TCB " & c2)
                             ba.Add("TCC " & c1)
-                            ba.Add("TCD " & dummy)
+                            ba.Add("TCD " & c0)
                         End If
                         ba.Add("FIT C")
                     Else
@@ -838,12 +837,12 @@ Public Class USBSensor
                     c3 = Format(csign * calset.CubicFit.Coeff(3), "0.0000000E0")
                     c2 = Format(csign * calset.CubicFit.Coeff(2), "0.0000000E0")
                     c1 = Format(csign * calset.CubicFit.Coeff(1), "0.0000000E0")
-                    dummy = Format(csign * calset.CubicFit.Coeff(0), "0.0000000E0")
+                    c0 = Format(csign * calset.CubicFit.Coeff(0), "0.0000000E0")
                     If burnComp OrElse burnBoth Then
                         ba.Add("CCA " & c3)
                         ba.Add("CCB " & c2)
                         ba.Add("CCC " & c1)
-                        ba.Add("CCD " & dummy)
+                        ba.Add("CCD " & c0)
                     End If
             End Select
 
@@ -1345,9 +1344,9 @@ Public Class USBSensor
 
                 ' get serial number
                 SerialPortSlowWrite("SS1" & vbCr)
-                Dim ff As String = thisPort.ReadTo(ControlChars.Cr).Trim
+                Dim reply As String = thisPort.ReadTo(ControlChars.Cr).Trim
                 thisPort.DiscardInBuffer()
-                _sensorName = ff
+                _sensorName = reply
                 If _sensorName = newName Then BurnSerialNo = _sensorName
                 Select Case _firmware
                     Case ENUM_FIRMWARE_VERSION.DQ4000, ENUM_FIRMWARE_VERSION.vCSD
@@ -1386,10 +1385,10 @@ Public Class USBSensor
 
                 'get sku
                 SerialPortSlowWrite("ss0" & vbCr)
-                Dim ff As String = thisPort.ReadTo(ControlChars.Cr).Trim
+                Dim reply As String = thisPort.ReadTo(ControlChars.Cr).Trim
                 thisPort.DiscardInBuffer()
 
-                _sku = ff
+                _sku = reply
 
                 If _sku = sku Then
                     BurnSKU = _sku
@@ -1431,12 +1430,12 @@ Public Class USBSensor
                 'get load capacity
                 SerialPortSlowWrite("SLC" & vbCr)
                 System.Threading.Thread.Sleep(500)
-                Dim ff As String = thisPort.ReadTo(ControlChars.Cr).Trim
+                Dim reply As String = thisPort.ReadTo(ControlChars.Cr).Trim
                 thisPort.DiscardInBuffer()
 
                 ' Returns the read-back value; any error returns 0 after the message box. A
                 ' negative read-back cannot convert to UShort and also ends in 0.
-                _loadCapacity = Val(ff)
+                _loadCapacity = Val(reply)
                 BurnLoadCapacity = _loadCapacity
                 Select Case _firmware
                     Case ENUM_FIRMWARE_VERSION.DQ4000, ENUM_FIRMWARE_VERSION.vCSD
@@ -1610,11 +1609,11 @@ RETRY2:
 
         'send the command
         Dim s As String
-        Dim sta As Boolean = True
+        Dim numericOnly As Boolean = True
         Try
 
             If strToWrite.StartsWith("$") Then
-                sta = False
+                numericOnly = False
                 strToWrite = strToWrite.Replace("$", String.Empty)
             End If
 
@@ -1623,7 +1622,7 @@ RETRY2:
             ' get the response
             s = thisPort.ReadTo(ControlChars.Cr).Trim
             thisPort.DiscardInBuffer()
-            If sta Then
+            If numericOnly Then
                 If IsNumeric(s) Then Return s Else Return defString
             Else
                 ' Under Option Compare Text "e" also counts as "E".

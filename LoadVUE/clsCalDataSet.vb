@@ -471,10 +471,10 @@ Public Class clsCalDataSet
     ''' Copies the items into a new list. For Double the copy is fully independent of the source.
     ''' </summary>
     Private Function CloneList(Of T)(ByVal source As List(Of T)) As List(Of T)
-        Dim cloneEnum As T
+        Dim item As T
         Dim retList As New List(Of T)
-        For Each cloneEnum In source
-            retList.Add(cloneEnum)
+        For Each item In source
+            retList.Add(item)
         Next
         Return retList
     End Function

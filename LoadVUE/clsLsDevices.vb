@@ -44,8 +44,8 @@ Public Class clsLsDevices
 
   Private WithEvents deleteILoadWatcher_ As New ManagementEventWatcher
   Private WithEvents addILoadWatcher_ As New ManagementEventWatcher
-  Private WithEvents deleteFtidWatcher_ As New ManagementEventWatcher
-  Private WithEvents addFtidWatcher_ As New ManagementEventWatcher
+  Private WithEvents deleteFtdiWatcher_ As New ManagementEventWatcher
+  Private WithEvents addFtdiWatcher_ As New ManagementEventWatcher
 
 
   Public Event Deleted(ByVal comPort As String)

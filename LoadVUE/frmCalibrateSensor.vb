@@ -568,7 +568,7 @@ Public Class frmCalibrateSensor
         capacityInLb_ = Math.Max(1, Val(txtCapacity.Text))
     End Sub
 
-    Private Sub cmdcopy2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCopy2.Click
+    Private Sub cmdCopy2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCopy2.Click
         If _sensor IsNot Nothing Then
 
 

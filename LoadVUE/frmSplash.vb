@@ -24,7 +24,7 @@ Public Class frmSplash
     End Sub
 
 
-    Private Sub gLsDevices__PortScanning(ByVal portName As String, ByVal baudrate As System.UInt32)
+    Private Sub clsLsDevices_PortScanning(ByVal portName As String, ByVal baudrate As System.UInt32)
         lblProgress.Text = String.Format("Scanning {0}, Baud: {1}...", portName, baudrate.ToString())
         Application.DoEvents()
         ' Keeps each port and baud rate on the label long enough to read.
@@ -34,7 +34,7 @@ Public Class frmSplash
     Private Sub ScanPorts()
         Dim msgResult As MsgBoxResult
 
-        AddHandler clsLsDevices.PortScanning, AddressOf gLsDevices__PortScanning
+        AddHandler clsLsDevices.PortScanning, AddressOf clsLsDevices_PortScanning
         gLsDevices_ = clsLsDevices.Instance
         Try
             ' Repeats until a device is found or the operator picks Cancel; Cancel leaves the
@@ -53,7 +53,7 @@ Public Class frmSplash
             MsgBox("Fatal error encountered. Program aborting..." & vbNewLine & ex.Message)
         End Try
         ' Later rescans, such as Reconnect, run after this form has closed.
-        RemoveHandler clsLsDevices.PortScanning, AddressOf gLsDevices__PortScanning
+        RemoveHandler clsLsDevices.PortScanning, AddressOf clsLsDevices_PortScanning
     End Sub
 
 End Class

@@ -341,7 +341,7 @@ Public Class frmVerifyDigitalSensor
         If msg = "" Then
             lblProg.Visible = False
         Else
-            Dim hold As Font = lblProg.Font
+            Dim normalFont As Font = lblProg.Font
             lblProg.Visible = True
             If isError Then lblProg.ForeColor = Color.Red
             lblProg.Text = msg
@@ -350,7 +350,7 @@ Public Class frmVerifyDigitalSensor
             ' then reverts to the normal color.
             System.Threading.Thread.Sleep(250)
             If isError Then
-                lblProg.Font = hold
+                lblProg.Font = normalFont
                 lblProg.ForeColor = Color.FromKnownColor(KnownColor.WindowText)
             End If
         End If
@@ -630,11 +630,11 @@ Public Class frmVerifyDigitalSensor
         SetControlStates()
     End Sub
 
-    Private Sub cmbCurveFitList_SelectionChangeCommitted(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbCurveFitMethod.SelectionChangeCommitted
+    Private Sub cmbCurveFitMethod_SelectionChangeCommitted(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbCurveFitMethod.SelectionChangeCommitted
         Dim value As ValueDescriptionPair
-        Dim task As ComboBox
-        task = CType(sender, ComboBox)
-        value = CType(task.SelectedItem, ValueDescriptionPair)
+        Dim curveFitCombo As ComboBox
+        curveFitCombo = CType(sender, ComboBox)
+        value = CType(curveFitCombo.SelectedItem, ValueDescriptionPair)
         _currentCurveFitMethod = CType(value.Value, Enum_FIT_TYPE)
 
         ' A two-way cubic needs at least 4 points in each direction.

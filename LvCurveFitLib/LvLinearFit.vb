@@ -13,7 +13,7 @@ Public Class LvLinearFit
         Dim numPoints As UInt16 = _x.Length
         Dim result As Polynomial
         Dim x_squeezed(numPoints - 1) As Double
-        Dim y_squeezed(NumPoints - 1) As Double
+        Dim y_squeezed(numPoints - 1) As Double
         Dim index As UInt16
         Dim index1 As Int16
         For index = 0 To x_squeezed.Length - 1

@@ -16,14 +16,14 @@ Public Class LvPwlWithOffset
 
   Private _xIntercept As Double
   ''' <summary>
-  ''' This moves the first x value onto xAtAtare. For example, _xv(0) = 0.2 with a tare at 0.5
+  ''' This moves the first x value onto xAtTare. For example, _xv(0) = 0.2 with a tare at 0.5
   ''' shifts every x by 0.3.
   ''' </summary>
-  Public Sub Tare(ByVal xAtAtare As Double)
+  Public Sub Tare(ByVal xAtTare As Double)
     Dim DeltaX As Double
     ' The shift is measured from the current first point, so taring twice at the same value moves
     ' nothing the second time.
-    DeltaX = xAtAtare - _xv(0)
+    DeltaX = xAtTare - _xv(0)
 
     'going to move all the x values up by the amount we 
     'want to shift the input data

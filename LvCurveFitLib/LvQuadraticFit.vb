@@ -19,9 +19,9 @@ Public Class LvQuadraticFit
   Public Overrides Sub Fit()
 
     ' There are two power columns plus a constant column, so each row reads [x², x, 1].
-    Dim nMAtrixColumns As UShort = 2
+    Dim nMatrixColumns As UShort = 2
     Dim tpoly As Polynomial
-    Dim vect(nMAtrixColumns - 1) As Double
+    Dim vect(nMatrixColumns - 1) As Double
     Dim nElements As UShort = _x.Length
     Dim vectY(nElements - 1) As Double, vectX(nElements - 1) As Double
 
@@ -34,14 +34,14 @@ Public Class LvQuadraticFit
     Next
 
     'now build the vector object
-    Dim mtrxData()() As Double = Matrix.CreateMatrixData(nElements, nMAtrixColumns + 1)
+    Dim mtrxData()() As Double = Matrix.CreateMatrixData(nElements, nMatrixColumns + 1)
 
     'go throug each row of the dense matrix
     For row As UShort = 0 To nElements - 1
       'make the last element in the row a 1
-      mtrxData(row)(nMAtrixColumns) = 1.0
+      mtrxData(row)(nMatrixColumns) = 1.0
       'now fill the rest of the row
-      For col As Short = nMAtrixColumns - 1 To 0 Step -1
+      For col As Short = nMatrixColumns - 1 To 0 Step -1
         'do the exponential
         mtrxData(row)(col) = mtrxData(row)(col + 1) * vectX(row)
       Next

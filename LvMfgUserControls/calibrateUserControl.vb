@@ -747,23 +747,23 @@ Partial Public Class calibrateUserControl
         ' LockWindowUpdate(0) below, or the control stops repainting.
         LockWindowUpdate(Me.Handle)
 
-        Dim flag As Boolean = chkOffset.Checked
+        Dim showOffsets As Boolean = chkOffset.Checked
 
         ' All row arrays are created together in CreateControls, so one length bounds every array.
         For i As UShort = 0 To _lblCCOffset.Length - 1
-            _lblCCOffset(i).Visible = flag
-            _txtCC(i).Visible = Not flag
+            _lblCCOffset(i).Visible = showOffsets
+            _txtCC(i).Visible = Not showOffsets
         Next
         ' Only digital modes swap CX, CR and TC. In voltage modes those columns were hidden at
         ' creation, and setting Visible here would bring them back.
         If _mode = Enum_MODE.calibrateDigital OrElse _mode = Enum_MODE.verifyDigital OrElse _mode = Enum_MODE.displayOnlyDigital Then
             For i As UShort = 0 To _lblCCOffset.Length - 1
-                _lblCXOffset(i).Visible = flag
-                _txtCX(i).Visible = Not flag
-                _lblCROffset(i).Visible = flag
-                _txtCR(i).Visible = Not flag
-                _lblTCOffset(i).Visible = flag
-                _txtTC(i).Visible = Not flag
+                _lblCXOffset(i).Visible = showOffsets
+                _txtCX(i).Visible = Not showOffsets
+                _lblCROffset(i).Visible = showOffsets
+                _txtCR(i).Visible = Not showOffsets
+                _lblTCOffset(i).Visible = showOffsets
+                _txtTC(i).Visible = Not showOffsets
             Next
 
         End If
