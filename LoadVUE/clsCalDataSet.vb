@@ -298,13 +298,6 @@ Public Class clsCalDataSet
         Dim yDataDown As List(Of Double) = Nothing
         Dim xDataUp As List(Of Double) = Nothing
         Dim yDataUp As List(Of Double) = Nothing
-        Dim xDataPwLDown As List(Of Double) = Nothing
-        Dim yDataPwlDown As List(Of Double) = Nothing
-
-        xDataUp = Nothing
-        yDataUp = Nothing
-        xDataPwLDown = Nothing
-        yDataPwlDown = Nothing
 
         ' These are the stored lists themselves, not copies.
         xData = _cc

@@ -369,7 +369,7 @@ Public Class clsLsDevices
     ''' </summary>
     Public Function Find(ByVal portName As String) As clsLsDevice
         For Each lsDev In lsDevices_
-            If lsDev.PortName = portName Then Return CType(lsDev, clsLsDevice)
+            If lsDev.PortName = portName Then Return lsDev
         Next
         Return Nothing
     End Function

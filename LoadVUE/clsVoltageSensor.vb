@@ -34,10 +34,6 @@ Public Class clsVoltageSensor
 
 #Region "CONSTRUCTOR"
     Sub New()
-        Dim ini As New LvIniFile
-
-        ini.Section = "VoltageSensorOptions"
-
         ' Must exist before RunWorkerAsync, since DoWork writes to it at once.
         voltsAvg = New clsMovingAverage(CUShort(readingsToAverage_))
 

@@ -8,8 +8,6 @@ Public Class frmSelectInterface
     Dim interfaceType_ As String = "None"
 
     Private Sub frmSelectInterface_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        Dim pIniFile As New LvIniFile
-        pIniFile.Section = "Interface"
         ' Runs on every close path, so either button's choice is written as it closes the form.
         SetInterfaceType(interfaceType_)
     End Sub

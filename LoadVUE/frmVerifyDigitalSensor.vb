@@ -276,8 +276,6 @@ Public Class frmVerifyDigitalSensor
     End Sub
 
     Private Sub ReadBurnt()
-        Dim burntCoeff(2) As String
-
         ShowStatusMessage("Reading burnt coefficients...")
         txtBurnt1.Clear()
         txtBurnt2.Clear()
